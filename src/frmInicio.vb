@@ -139,9 +139,9 @@ Public Class frmInicio
 
             Dim URL As String
             If System.Environment.Is64BitOperatingSystem Then
-                URL = "https://descargas.example/download?id=ARCHIVO_ID&export=download&confirm=t"
+                URL = My.Settings.ServidorDescargas & "/download?id=ARCHIVO_ID&export=download&confirm=t"
             Else
-                URL = "https://descargas.example/download?id=ARCHIVO_ID&export=download&confirm=t"
+                URL = My.Settings.ServidorDescargas & "/download?id=ARCHIVO_ID&export=download&confirm=t"
             End If
 
             .Files.Add(New SysaZo.Bn.Classes.FileDownloader.FileInfo(URL))
