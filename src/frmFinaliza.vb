@@ -10,9 +10,9 @@ Public Class frmFinaliza
     End Sub
 
     Private Sub llenarWeb()
-        ' Day is taken from yesterday; month from today.
+        ' Day and month are both taken from yesterday's date.
         Dim dia As String = DateAdd(DateInterval.Day, -1, Now).Day
-        Dim mes As String = Now.Month
+        Dim mes As String = DateAdd(DateInterval.Day, -1, Now).Month
         WebBrowser1.ScrollBarsEnabled = False
         WebBrowser1.Navigate("http://www.avisos-descarga.example/publico/a2/avidescarga.aspx?Dia=" & dia & "&Mes=" & mes)
     End Sub

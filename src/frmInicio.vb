@@ -215,6 +215,14 @@ Public Class frmInicio
     End Sub
 
     Private Sub verificarFrameWork()
+        'Versiones del .NET Framework instaladas: una clave ausente es una version no instalada
+        Dim ndp As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\NET Framework Setup\NDP\"
+        Me.frameWork2 = My.Computer.Registry.GetValue(ndp & "v2.0.50727", "Install", 0) = 1
+        Me.frameWork3 = My.Computer.Registry.GetValue(ndp & "v3.0", "Install", 0) = 1
+        Me.frameWork35 = My.Computer.Registry.GetValue(ndp & "v3.5", "Install", 0) = 1
+        Me.frameWork4 = My.Computer.Registry.GetValue(ndp & "v4\Full", "Install", 0) = 1
+        Me.frameWorkOK = Me.frameWork2 Or Me.frameWork3 Or Me.frameWork35 Or Me.frameWork4
+        Me.ultimoFrameWork = If(Me.frameWork4, "4.0", If(Me.frameWork35, "3.5", If(Me.frameWork3, "3.0", If(Me.frameWork2, "2.0", ""))))
     End Sub
 
 End Class
