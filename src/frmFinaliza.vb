@@ -18,9 +18,9 @@ Public Class frmFinaliza
     End Sub
 
     Private Sub btnFinalizar_Click(sender As Object, e As EventArgs) Handles btnFinalizar.Click
-        ' Exact URL match: any query string, trailing slash or other variant counts as not
-        ' submitted.
-        If WebBrowser1.Document.Url.ToString.Equals("http://www.avisos-descarga.example/publico/a2/avidescargaok.aspx") Then
+        ' Exact URL match: any query string, trailing slash or other variant, or no page loaded
+        ' yet, counts as not submitted.
+        If WebBrowser1.Document?.Url?.ToString.Equals("http://www.avisos-descarga.example/publico/a2/avidescargaok.aspx") Then
             envio = True
             Me.Close()
         Else

@@ -18,7 +18,7 @@ Public Class frmInicio
     ''' pero esta en ingles
     ''' </summary>
     Public ruta As String = System.Environment.CurrentDirectory
-    Public tamArchivo As Long = 0
+    Public tamArchivo As Long = 4000000000
     Public descargo As Boolean = False
     Public envioFormularioAdmes As Boolean
     Public frameWorkOK As Boolean = False

@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Windows.Forms
 Imports Microsoft.Win32
 Imports Xunit
 
@@ -24,6 +25,31 @@ Public Class FrmInicioTests
             Finally
                 Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Microsoft\NET Framework Setup")
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutAPartialFileFourGigabytesAreStillRequired()
+        Using forma As New frmInicio
+            Assert.Equal(4000000000L, forma.tamArchivo)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FinalizarBeforeAnyPageLoadsAsksInsteadOfFailing()
+        Using forma As New frmFinaliza
+            forma.Show()
+            ' Answers the "Desea FINALIZAR igualmente?" box by closing it.
+            Dim responder As New Timer With {.Interval = 500}
+            AddHandler responder.Tick, Sub()
+                                           For Each abierta As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                               If abierta IsNot forma Then abierta.Close()
+                                           Next
+                                       End Sub
+            responder.Start()
+            GetType(frmFinaliza).GetMethod("btnFinalizar_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(forma, {forma, EventArgs.Empty})
+            responder.Stop()
+            Assert.False(forma.envio)
         End Using
     End Sub
 
