@@ -40,7 +40,7 @@ Public Class frmInicio
     ''' Also called directly from administraBotones to refresh the label and buttons after the
     ''' report window closes.
     ''' </summary>
-    Private Sub downloader_ProgressChanged() Handles descarga.ProgressChanged
+    Private Sub descarga_ProgressChanged() Handles descarga.ProgressChanged
 
         'Muestro el progreso
         Me.btnPausar.Enabled = True
@@ -86,7 +86,7 @@ Public Class frmInicio
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmInicio_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.verificarFrameWork()
 
@@ -180,7 +180,7 @@ Public Class frmInicio
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnInformar.Click
+    Private Sub btnInformar_Click(sender As Object, e As EventArgs) Handles btnInformar.Click
 
         Dim otro As New frmFinaliza
         otro.ShowDialog()
@@ -196,7 +196,7 @@ Public Class frmInicio
             If Me.descarga.CurrentFilePercentage = 100 Then
                 Me.btnCerrar.Enabled = True
                 Me.btnInformar.Enabled = False
-                Me.downloader_ProgressChanged()
+                Me.descarga_ProgressChanged()
             End If
         End If
 
