@@ -11,8 +11,9 @@ Public Class frmFinaliza
 
     Private Sub llenarWeb()
         ' Day and month are both taken from yesterday's date.
-        Dim dia As String = DateAdd(DateInterval.Day, -1, Now).Day
-        Dim mes As String = DateAdd(DateInterval.Day, -1, Now).Month
+        Dim ayer As Date = DateAdd(DateInterval.Day, -1, Now)
+        Dim dia As String = ayer.Day
+        Dim mes As String = ayer.Month
         WebBrowser1.ScrollBarsEnabled = False
         WebBrowser1.Navigate("http://www.avisos-descarga.example/publico/a2/avidescarga.aspx?Dia=" & dia & "&Mes=" & mes)
     End Sub
